@@ -211,7 +211,7 @@ Public Class ZT2
             End If
 
             If Active = True And RawToDisk.Checked = True Then
-                sw.Write(Chr(rx))
+                sw.BaseStream.WriteByte(rx)
             End If
         End While
     End Sub
@@ -275,6 +275,7 @@ Public Class ZT2
 
     Private Sub Cm_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cm.TextChanged
         My.Settings.Cm = Cm.Text
+        My.Settings.Save()
     End Sub
 
 End Class
