@@ -49,12 +49,12 @@ Public Class WidebandTests
             Ui(Sub()
                    Zt2.ComPortName.SelectedItem = Line.Port
                    Zt2.RawToDisk.Checked = True
-                   Zt2.Cm.Text = "2"
                End Sub)
             ZT2Logger.My.Settings.SavePath = Folder
             Zt2.BeginInvoke(New MethodInvoker(Sub() Zt2.RawLogPath.PerformClick()))
             CloseDialog()
             WaitFor(Function() Ui(Function() Zt2.LogPath.Text = Folder & "\"))
+            Ui(Sub() Zt2.Cm.Text = "2")
             ZT2Logger.My.Settings.Reload()
             Choose("ZT2")
             Zt2 = CType(Wideband(), ZT2Logger.ZT2)
