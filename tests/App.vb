@@ -30,7 +30,7 @@ Module App
         UiThread.IsBackground = True
         UiThread.Start()
         Dim Form As MitsuLogger.Mitsulogger = WaitFor(Function() Application.OpenForms.OfType(Of MitsuLogger.Mitsulogger).FirstOrDefault())
-        WaitFor(Function() CBool(Form.Invoke(Function() Form.StatusWindow.Text <> "")))
+        WaitFor(Function() CBool(Form.Invoke(Function() Form.StatusWindow.Text <> "" And Form.ReDetect.CanSelect)))
         Return Form
     End Function
 
@@ -43,7 +43,7 @@ Module App
             Environment.Exit(0)
         End If
         Ui(Sub() Window.LogDelimiter.Text = args(0))
-        Window.BeginInvoke(New MethodInvoker(Sub() Window.Button2.PerformClick()))
+        Click(Window.Button2, False)
         Threading.Thread.Sleep(30000)
     End Sub
 
@@ -53,6 +53,13 @@ Module App
 
     Public Sub Ui(ByVal a As Action)
         Ecu.Invoke(a)
+    End Sub
+
+    ' Clicks a button as a user does, once it can be clicked; with wait False it does not wait for
+    ' the click's handler to end.
+    Public Sub Click(ByVal button As Button, Optional ByVal wait As Boolean = True)
+        WaitFor(Function() Ui(Function() button.CanSelect))
+        If wait Then Ui(Sub() button.PerformClick()) Else Ecu.BeginInvoke(New MethodInvoker(Sub() button.PerformClick()))
     End Sub
 
     ' Calls f until it gives something other than Nothing or False, for 30 seconds at most.
@@ -104,11 +111,11 @@ Module App
     Public Function LogRun(Optional ByVal during As Action = Nothing) As String
         Dim Before() As String = Directory.GetFiles(Folder)
         Ui(Sub() Ecu.LogPath.Text = Folder & "\")
-        Ecu.BeginInvoke(New MethodInvoker(Sub() Ecu.Button1.PerformClick()))
+        Click(Ecu.Button1, False)
         WaitFor(Function() Ui(Function() Ecu.Button1.Text = "Stop Logging"))
         If during IsNot Nothing Then during()
         Threading.Thread.Sleep(1500)
-        Ui(Sub() Ecu.Button1.PerformClick())
+        Click(Ecu.Button1)
         WaitFor(Function() Ui(Function() Ecu.StatusWindow.Text.Contains("Closing Log File")))
         Return Directory.GetFiles(Folder, "20*-*").Except(Before).Single()
     End Function
@@ -130,7 +137,7 @@ Module App
     Public Sub Cable(ByVal image As String)
         Dim Window As MitsuLogger.Mitsulogger = Ecu
         Environment.SetEnvironmentVariable("ECU_IMAGE", image)
-        Ui(Sub() Window.ReDetect.PerformClick())
+        Click(Window.ReDetect)
     End Sub
 End Module
 

@@ -107,7 +107,7 @@ Public Class EcuLoggerTests
     Public Sub SilentEcuEndsAfterFiveAttemptsInInitializationTimeout()
         Cable(Path.Combine(Folder, "missing.bin"))
         Choose("none")
-        Ecu.BeginInvoke(New MethodInvoker(Sub() Ecu.Button1.PerformClick()))
+        Click(Ecu.Button1, False)
         WaitFor(Function() Status().EndsWith("Initialization Timeout...."))
         Assert.Equal(5, Status().Split({"Initializing....."}, StringSplitOptions.None).Length - 1)
         Assert.True(Ui(Function() Ecu.ReDetect.Enabled And Ecu.DemoMode.Enabled And Ecu.Button1.Text = "Start Logging"))
@@ -118,7 +118,7 @@ Public Class EcuLoggerTests
         Cable(EcuImage())
         Environment.SetEnvironmentVariable("ECU_IMAGE", Nothing)
         Choose("none")
-        Ecu.BeginInvoke(New MethodInvoker(Sub() Ecu.Button1.PerformClick()))
+        Click(Ecu.Button1, False)
         CloseDialog()
         Assert.True(WaitFor(Function() Ui(Function() Ecu.ReDetect.Enabled And Ecu.FTDevice.Enabled)))
         Assert.Equal("Starting Logger in Live Mode" & vbCrLf, Status())
@@ -129,15 +129,15 @@ Public Class EcuLoggerTests
         Ui(Sub()
                Ecu.InjScale.Text = "1" : Ecu.InjLatency14v.Text = "1" : Ecu.InjLatency11v.Text = "1"
                Ecu.BaudRate.Text = "1" : Ecu.ResponseWait.Text = "1" : Ecu.LogDelimiter.Text = "|"
-               Ecu.Button3.PerformClick()
            End Sub)
+        Click(Ecu.Button3)
         Assert.Equal("513 0.432 0.672 15625 0 ,", Ui(Function() String.Join(" ", Ecu.InjScale.Text, Ecu.InjLatency14v.Text, Ecu.InjLatency11v.Text, Ecu.BaudRate.Text, Ecu.ResponseWait.Text, Ecu.LogDelimiter.Text)))
     End Sub
 
     <Fact>
     Public Sub BrowseEndsTheLogPathInABackslash()
         Ui(Sub() Ecu.LogPath.Text = Folder)
-        Ecu.BeginInvoke(New MethodInvoker(Sub() Ecu.Button4.PerformClick()))
+        Click(Ecu.Button4, False)
         CloseDialog()
         Assert.Equal(Folder & "\", WaitFor(Function() Ui(Function() If(Ecu.LogPath.Text.EndsWith("\"), Ecu.LogPath.Text, Nothing))))
     End Sub

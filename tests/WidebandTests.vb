@@ -32,12 +32,12 @@ Public Class WidebandTests
     <Fact>
     Public Sub Zt2PortThatDoesNotExistShowsCommunicationError()
         Cable(Nothing)
-        ZT2Logger.My.Settings.PortName = "COM3"
+        Ui(Sub() ZT2Logger.My.Settings.PortName = "COM3")
         Choose("ZT2")
-        Ecu.BeginInvoke(New MethodInvoker(Sub() Ecu.Button1.PerformClick()))
+        Click(Ecu.Button1, False)
         Assert.Equal("Communication Error", CloseDialog())
         WaitFor(Function() Ui(Function() Ecu.Button1.Text = "Stop Logging"))
-        Ui(Sub() Ecu.Button1.PerformClick())
+        Click(Ecu.Button1)
         WaitFor(Function() Ui(Function() Ecu.StatusWindow.Text.Contains("Closing Log File")))
     End Sub
 
@@ -50,12 +50,12 @@ Public Class WidebandTests
                    Zt2.ComPortName.SelectedItem = Line.Port
                    Zt2.RawToDisk.Checked = True
                End Sub)
-            ZT2Logger.My.Settings.SavePath = Folder
-            Zt2.BeginInvoke(New MethodInvoker(Sub() Zt2.RawLogPath.PerformClick()))
+            Ui(Sub() ZT2Logger.My.Settings.SavePath = Folder)
+            Click(Zt2.RawLogPath, False)
             CloseDialog()
             WaitFor(Function() Ui(Function() Zt2.LogPath.Text = Folder & "\"))
             Ui(Sub() Zt2.Cm.Text = "2")
-            ZT2Logger.My.Settings.Reload()
+            Ui(Sub() ZT2Logger.My.Settings.Reload())
             Choose("ZT2")
             Zt2 = CType(Wideband(), ZT2Logger.ZT2)
             Assert.Equal(Line.Port & "|True|2|9600|" & Folder & "\", Ui(Function() String.Join("|", Zt2.ComPortName.Text, Zt2.RawToDisk.Checked, Zt2.Cm.Text, Zt2.ComboBox2.Text, Zt2.LogPath.Text)))
