@@ -16,6 +16,7 @@ Namespace Global.System.IO.Ports
         Public Property ReadTimeout As Integer = -1
         Public Property WriteTimeout As Integer = -1
         Private Port As FileStream
+        Private Reader As Global.System.Threading.Thread
         Private ReadOnly Received As New Global.System.Collections.Generic.Queue(Of Byte)
 
         Public Sub New(ByVal container As Global.System.ComponentModel.IContainer)
@@ -30,12 +31,11 @@ Namespace Global.System.IO.Ports
 
         Public Sub Open()
             Port = New FileStream(PortName, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
-            Dim Reader As New Global.System.Threading.Thread(AddressOf ReadLoop)
+            Reader = New Global.System.Threading.Thread(AddressOf ReadLoop)
             Reader.IsBackground = True
             Reader.Start(Port)
         End Sub
 
-        ' A read that is waiting holds the file open until it returns; what it then brings is dropped.
         Private Sub ReadLoop(ByVal source As Object)
             Dim Stream As FileStream = CType(source, FileStream)
             Dim Buffer(255) As Byte
@@ -52,8 +52,7 @@ Namespace Global.System.IO.Ports
                     RaiseEvent DataReceived(Me, Nothing)
                 Loop
             Catch ex As IOException
-                ' The file was closed or the device went away: the reader ends.
-            Catch ex As ObjectDisposedException
+                ' The device went away: the reader ends.
             End Try
         End Sub
 
@@ -61,6 +60,10 @@ Namespace Global.System.IO.Ports
             If Port Is Nothing Then Exit Sub
             Dim Stream As FileStream = Port
             Port = Nothing
+            ' The reader is ended before the file is closed: under Mono a read that waits would
+            ' otherwise go on with the file's number, which the next file opened is given.
+            Reader.Abort()
+            Reader.Join()
             Stream.Close()
             SyncLock Received
                 Received.Clear()

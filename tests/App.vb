@@ -29,7 +29,8 @@ Module App
         Dim UiThread As New Threading.Thread(Sub() MitsuLogger.My.MyApplication.Main(args))
         UiThread.IsBackground = True
         UiThread.Start()
-        Dim Form As MitsuLogger.Mitsulogger = WaitFor(Function() Application.OpenForms.OfType(Of MitsuLogger.Mitsulogger).FirstOrDefault())
+        ' Invoke runs on the calling thread until the window's handle exists, so it waits for that.
+        Dim Form As MitsuLogger.Mitsulogger = WaitFor(Function() Application.OpenForms.OfType(Of MitsuLogger.Mitsulogger).FirstOrDefault(Function(f) f.IsHandleCreated))
         WaitFor(Function() CBool(Form.Invoke(Function() Form.StatusWindow.Text <> "" And Form.ReDetect.CanSelect)))
         Return Form
     End Function
