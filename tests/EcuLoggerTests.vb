@@ -61,13 +61,22 @@ Public Class EcuLoggerTests
         Assert.EndsWith(",6250", Lines.Last())
     End Sub
 
+    ' Duty's formula here also takes the injector latencies as typed in their fields.
     <Fact>
-    Public Sub ValuesShowAsTheirDisplayTypeAndComputedItemsUseTheOthers()
+    Public Sub ValuesShowAsTheirDisplayTypeAndComputedItemsUseTheOthersAndTheLatencies()
         Cable(EcuImage(&H21, 200, &H29, 40, &H26, &HAB, &H2, 5, &H13, &H7F))
         Choose("none")
         Ticks("RPM", "InjPulse", "Duty", "Knock", "Flags", "Reply")
-        Dim Row() As String = File.ReadAllLines(LogRun())(1).Split(","c)
-        Assert.Equal({"6250", "10.26", "53.438", "&hAB", "0000000000000101", "[13:7F]"}, Row.Skip(3))
+        Ui(Sub()
+               Ecu.InjLatency14v.Text = "0.432" : Ecu.InjLatency11v.Text = "0.672"
+               Ecu.ListView1.Items("Duty").SubItems(3).Text = "rpm*injpulse/1200+injectorlatency14v*1000+injectorlatency11v*1000"
+           End Sub)
+        Try
+            Dim Row() As String = File.ReadAllLines(LogRun())(1).Split(","c)
+            Assert.Equal({"6250", "10.26", "1157.438", "&hAB", "0000000000000101", "[13:7F]"}, Row.Skip(3))
+        Finally
+            Ui(Sub() Ecu.ListView1.Items("Duty").SubItems(3).Text = "rpm*injpulse/1200")
+        End Try
     End Sub
 
     <Fact>

@@ -634,9 +634,9 @@ Public Class Mitsulogger
         Dim RetVar As String
         Dim Data As String
         Dim I As Integer
-        Dim TempVar14v As Integer
-        Dim TempVar11v As Integer
-        Dim InjectorPWscale As Integer
+        Dim TempVar14v As Double
+        Dim TempVar11v As Double
+        Dim InjectorPWscale As Double
         TempVar14v = Val(InjLatency14v.Text)
         TempVar11v = Val(InjLatency11v.Text)
         InjectorPWscale = Val(InjScale.Text)
