@@ -1,7 +1,8 @@
 Public Class WidebandTests
 
-    ' Noise, then a frame: sync 0 1 2 and ten payload bytes.
-    Private Shared ReadOnly Frame As Byte() = {7, 0, 1, 2, 147, 16, 1, 100, 0, 45, 0, 0, 255, 0}
+    ' Noise, a frame whose payload holds 0 1 2 (a new frame seems to start there, and is cut short
+    ' by the next one), then a frame: sync 0 1 2 and ten payload bytes, EGT's high byte not 0.
+    Private Shared ReadOnly Frame As Byte() = {7, 0, 1, 2, 147, 0, 1, 2, 0, 45, 0, 0, 255, 0, 0, 1, 2, 147, 16, 1, 100, 0, 45, 1, 0, 255, 0}
 
     <Fact>
     Public Sub Zt2FramesReachItsTextBoxesTheLogAndTheRawFile()
@@ -20,9 +21,9 @@ Public Class WidebandTests
                                                                   Assert.Equal(AscW("X"), Line.Received())
                                                                   Line.Send(Frame)
                                                               End Sub))
-            Assert.EndsWith(",RPM,AFR,EGT,MAP,RPM,USER1", Lines(0))
+            Assert.EndsWith(",RPM,AFR,MAP,EGT,RPM,USER1", Lines(0))
             Assert.EndsWith(",14.7,272,4.5,23040.058982551,5", Lines.Last())
-            Assert.Equal("AFR,EGT,MAP,RPM,USER1" & vbCrLf & "14.7,272,4.5,23040.058982551,5", WaitFor(Function() Ui(Function() If(Zt2.TextBox2.Text.EndsWith(",5"), Zt2.TextBox2.Text, Nothing))))
+            Assert.Equal("AFR,MAP,EGT,RPM,USER1" & vbCrLf & "14.7,272,4.5,23040.058982551,5", WaitFor(Function() Ui(Function() If(Zt2.TextBox2.Text.EndsWith(",5"), Zt2.TextBox2.Text, Nothing))))
             Assert.Equal(Frame, File.ReadAllBytes(Directory.GetFiles(Path.Combine(Folder, "raw"), "ZT2_*.zt2").Single()))
             Choose("none")
             Assert.False(Zt2.SerialPort1.IsOpen)

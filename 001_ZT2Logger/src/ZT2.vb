@@ -19,10 +19,11 @@ Public Class ZT2
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SerialPort1.Close()
+        If Active = True And RawToDisk.Checked = True Then sw.Close()
     End Sub
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ZT2_Header = "AFR,EGT,MAP,RPM,USER1"
+        ZT2_Header = "AFR,MAP,EGT,RPM,USER1"
         Header = ZT2_Header
         AutoDetect = True
 
@@ -133,7 +134,10 @@ Public Class ZT2
                 Active = True
             Else
                 Threading.Thread.Sleep(300)
-                Active = False
+                ' Taken with the receive thread's write below, so sw is not closed under it.
+                SyncLock Me
+                    Active = False
+                End SyncLock
                 RawToDisk.Enabled = True
                 Cm.Enabled = True
                 ComPortName.Enabled = True
@@ -172,8 +176,9 @@ Public Class ZT2
 
                 thirdbyte = True
                 ' The 2 has already been appended at the top of the loop, so clearing here leaves
-                ' LogLineTmp holding only payload bytes.
+                ' LogLineTmp holding only payload bytes, and the count starts again with them.
                 LogLineTmp = ""
+                BlockCount = 0
                 firstbyte = False
                 secondbyte = False
             End If
@@ -200,7 +205,7 @@ Public Class ZT2
                     LogLine = LogLine & MapV & ","
 
                     'EGT
-                    LogLine = LogLine & (Asc(Mid(LogLineTmp, 6, 1)) / 10) * (1 * (Asc(Mid(LogLineTmp, 7, 1)) > 0) Or 1) & ","
+                    LogLine = LogLine & (Asc(Mid(LogLineTmp, 6, 1)) / 10) * (1 * Convert.ToInt32(Asc(Mid(LogLineTmp, 7, 1)) > 0) Or 1) & ","
 
                     'RPM
                     LogLine = LogLine & (60 / (Val(Cm.Text) * (Asc(Mid(LogLineTmp, 4, 1)) + (Asc(Mid(LogLineTmp, 5, 1)) * 256)) * 26.0416 * 0.000001)) & ","
@@ -210,9 +215,11 @@ Public Class ZT2
                 End If
             End If
 
-            If Active = True And RawToDisk.Checked = True Then
-                sw.BaseStream.WriteByte(rx)
-            End If
+            SyncLock Me
+                If Active = True And RawToDisk.Checked = True Then
+                    sw.BaseStream.WriteByte(rx)
+                End If
+            End SyncLock
         End While
     End Sub
 
