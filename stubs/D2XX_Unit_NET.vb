@@ -2,7 +2,8 @@
 ' the members the ECU logger uses are here. The environment variable ECU_IMAGE names a file that acts
 ' as the ECU's memory: when it is set, one "OpenPort" device is listed. Each byte written is answered
 ' by its echo and the image's byte at that offset; past the image's end, or with no readable image,
-' nothing is answered. Strings carry bytes as VB's Chr and Asc do.
+' nothing is answered. As with the real driver, an open device cannot be opened again until it is
+' closed. Strings carry bytes as VB's Chr and Asc do.
 Module D2XX_Unit_NET
     Public FT_Status As Integer
     Public FT_Handle As Integer
@@ -27,6 +28,7 @@ Module D2XX_Unit_NET
     Private Const DeviceSerial As String = "ECU00001"
     Private Const DeviceDescription As String = "OpenPort ECU image"
     Private RxQueue As String = ""
+    Private Opened As Boolean
 
     Private Function DevicePresent() As Boolean
         Return Environment.GetEnvironmentVariable("ECU_IMAGE") <> ""
@@ -48,8 +50,9 @@ Module D2XX_Unit_NET
     End Function
 
     Public Function FT_OpenByDescription(ByVal Description As String, ByVal dwFlags As Integer, ByRef Handle As Integer) As Integer
-        If Not DevicePresent() Or Description <> DeviceDescription Then Return FT_DEVICE_NOT_OPENED
+        If Not DevicePresent() Or Description <> DeviceDescription Or Opened Then Return FT_DEVICE_NOT_OPENED
         Handle = 1
+        Opened = True
         RxQueue = ""
         Return FT_OK
     End Function
@@ -125,6 +128,7 @@ Module D2XX_Unit_NET
 
     Public Function FT_Close(ByVal Handle As Integer) As Integer
         RxQueue = ""
+        Opened = False
         Return FT_OK
     End Function
 End Module

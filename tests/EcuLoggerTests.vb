@@ -49,16 +49,20 @@ Public Class EcuLoggerTests
         Assert.Matches("^1;[^,;]+;[^,;]+;[^,;]+;[^,;]+$", Lines(2))
     End Sub
 
+    ' RPM's reply byte is a space (32). The image ends after RPM's address, so Boost gets no reply
+    ' and is left out of the rows.
     <Fact>
     Public Sub LiveLogPutsTheEcuReplyIntoTheItemFormula()
-        Cable(EcuImage(&H21, 200))
+        Dim Image As String = EcuImage(&H21, &H20)
+        File.WriteAllBytes(Image, File.ReadAllBytes(Image).Take(&H22).ToArray())
+        Cable(Image)
         Choose("none")
-        Ticks("RPM")
+        Ticks("RPM", "Boost")
         Dim Lines() As String = File.ReadAllLines(LogRun())
         Assert.StartsWith("Starting Logger in Live Mode", Status())
-        Assert.Equal("LogID,LogEntryDate,LogEntrySeconds,RPM", Lines(0))
-        Assert.EndsWith(",6250", Lines(1))
-        Assert.EndsWith(",6250", Lines.Last())
+        Assert.Equal("LogID,LogEntryDate,LogEntrySeconds,RPM,Boost", Lines(0))
+        Assert.EndsWith(",1000", Lines(1))
+        Assert.EndsWith(",1000", Lines.Last())
     End Sub
 
     ' Duty's formula here also takes the injector latencies as typed in their fields.
@@ -120,6 +124,10 @@ Public Class EcuLoggerTests
         WaitFor(Function() Status().EndsWith("Initialization Timeout...."))
         Assert.Equal(5, Status().Split({"Initializing....."}, StringSplitOptions.None).Length - 1)
         Assert.True(Ui(Function() Ecu.ReDetect.Enabled And Ecu.DemoMode.Enabled And Ecu.Button1.Text = "Start Logging"))
+        ' The cable is closed again, so the next start opens it.
+        EcuImage(&H21, 200)
+        Ticks("RPM")
+        Assert.EndsWith(",6250", File.ReadAllLines(LogRun()).Last())
     End Sub
 
     <Fact>

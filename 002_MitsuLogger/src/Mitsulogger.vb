@@ -76,6 +76,7 @@ Public Class Mitsulogger
                     If FTDevice.Items.Count > 0 Then FTDevice.Enabled = True
                     ReDetect.Enabled = True
                     DemoMode.Enabled = True
+                    closeDevice()
                     Exit Sub
                 End If
 
@@ -85,6 +86,7 @@ Public Class Mitsulogger
                     If FTDevice.Items.Count > 0 Then FTDevice.Enabled = True
                     ReDetect.Enabled = True
                     DemoMode.Enabled = True
+                    closeDevice()
                     Exit Sub
                 End If
 
@@ -93,6 +95,7 @@ Public Class Mitsulogger
                     If FTDevice.Items.Count > 0 Then FTDevice.Enabled = True
                     ReDetect.Enabled = True
                     DemoMode.Enabled = True
+                    closeDevice()
                     Exit Sub
                 End If
 
@@ -101,6 +104,7 @@ Public Class Mitsulogger
                     If FTDevice.Items.Count > 0 Then FTDevice.Enabled = True
                     ReDetect.Enabled = True
                     DemoMode.Enabled = True
+                    closeDevice()
                     Exit Sub
                 End If
 
@@ -110,6 +114,7 @@ Public Class Mitsulogger
                     ReDetect.Enabled = True
                     DemoMode.Enabled = True
 
+                    closeDevice()
                     Exit Sub
                 End If
 
@@ -121,6 +126,7 @@ Public Class Mitsulogger
                     If FTDevice.Items.Count > 0 Then FTDevice.Enabled = True
                     ReDetect.Enabled = True
                     DemoMode.Enabled = True
+                    closeDevice()
                     Exit Sub
                 End If
 
@@ -130,6 +136,7 @@ Public Class Mitsulogger
                     If FTDevice.Items.Count > 0 Then FTDevice.Enabled = True
                     ReDetect.Enabled = True
                     DemoMode.Enabled = True
+                    closeDevice()
                     Exit Sub
                 End If
 
@@ -140,6 +147,7 @@ Public Class Mitsulogger
                     If FTDevice.Items.Count > 0 Then FTDevice.Enabled = True
                     ReDetect.Enabled = True
                     DemoMode.Enabled = True
+                    closeDevice()
                     Exit Sub
                 End If
 
@@ -164,10 +172,11 @@ Public Class Mitsulogger
                         D2XX_Unit_NET.Sleep(150)
                         I = I + 1
                     Loop Until Len(TempStringData) >= 4
-                    ' After 5 failed attempts, logging does not start and the controls are enabled
-                    ' again.
+                    ' After 5 failed attempts, logging does not start, the device is closed and the
+                    ' controls are enabled again.
                     If Len(TempStringData) < 4 Then
                         StatusWindow.Text = StatusWindow.Text & "Initialization Timeout...."
+                        closeDevice()
                         If FTDevice.Items.Count > 0 Then FTDevice.Enabled = True
                         ReDetect.Enabled = True
                         DemoMode.Enabled = True
@@ -405,9 +414,11 @@ Public Class Mitsulogger
         Delimiter = LogDelimiter.Text
 
         ' This counts seconds since midnight with milliseconds, e.g. 14:05:09.250 gives 50709.25.
-        ' The logged value is this minus the value taken at the first row.
+        ' The logged value is this minus the value taken at the first row, which moves back a day
+        ' once midnight has passed.
         Seconds = ((System.DateTime.Now.Hour * 3600) + (System.DateTime.Now.Minute * 60) + System.DateTime.Now.Second + (System.DateTime.Now.Millisecond * 0.001))
         If FirstLine Then StartTime = Seconds
+        If Seconds < StartTime Then StartTime = StartTime - 86400
         ' Month and day are not zero-padded here, so month 3 is written as "3".
         Retval = System.DateTime.Now.Year & "-"
         Retval = Retval & System.DateTime.Now.Month & "-"
@@ -468,8 +479,8 @@ Public Class Mitsulogger
 
                 End If
                 ' The first reply byte must echo the request byte. The hex comparison ignores
-                ' case. If they differ, nothing for this item is added to the row.
-                If UCase(Strings.Right("00" & DecHex(Asc(Strings.Left(Bytes, 1))), 2)) = UCase(ListView1.Items(I).SubItems(2).Text) Or Strings.Left(Bytes, 2) = "--" Then
+                ' case. If they differ, or there is no reply, nothing for this item is added to the row.
+                If (Bytes <> "" AndAlso UCase(Strings.Right("00" & DecHex(Asc(Strings.Left(Bytes, 1))), 2)) = UCase(ListView1.Items(I).SubItems(2).Text)) Or Strings.Left(Bytes, 2) = "--" Then
                     Select Case Command
                         Case "yy"
                             If UNC = 2 Then

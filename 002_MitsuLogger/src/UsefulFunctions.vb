@@ -99,13 +99,13 @@ Module UsefulFunctions
         End If
         ' Zero means read everything currently queued.
         If num7 = 0 Then num7 = FT_RxQ_Bytes
-        ' The buffer is padded with spaces, and Trim removes them from the result.
+        ' The buffer is padded with spaces; only the bOut bytes read are returned.
         stmp = Space(num7 + 1)
         FT_Status = FT_Read_String(FT_Handle, stmp, num7, bOut)
         If (FT_Status <> FT_OK) Then
             Return ""
         End If
-        Return Trim(stmp)
+        Return Left(stmp, bOut)
     End Function
     Sub closeDevice()
         FT_Status = FT_Close(FT_Handle)
