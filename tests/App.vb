@@ -29,8 +29,9 @@ Module App
         Dim UiThread As New Threading.Thread(Sub() MitsuLogger.My.MyApplication.Main(args))
         UiThread.IsBackground = True
         UiThread.Start()
-        ' Invoke runs on the calling thread until the window's handle exists, so it waits for that.
-        Dim Form As MitsuLogger.Mitsulogger = WaitFor(Function() Application.OpenForms.OfType(Of MitsuLogger.Mitsulogger).FirstOrDefault(Function(f) f.IsHandleCreated))
+        ' Invoke runs on the calling thread until the window has finished making its handle, which
+        ' under Mono is only after its Load handler, so it waits for InvokeRequired.
+        Dim Form As MitsuLogger.Mitsulogger = WaitFor(Function() Application.OpenForms.OfType(Of MitsuLogger.Mitsulogger).FirstOrDefault(Function(f) f.InvokeRequired))
         WaitFor(Function() CBool(Form.Invoke(Function() Form.StatusWindow.Text <> "" And Form.ReDetect.CanSelect)))
         Return Form
     End Function
