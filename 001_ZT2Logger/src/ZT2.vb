@@ -19,7 +19,11 @@ Public Class ZT2
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SerialPort1.Close()
-        If Active = True And RawToDisk.Checked = True Then sw.Close()
+        ' Taken with the receive thread's write, as on stop, so sw is not closed under it.
+        SyncLock Me
+            If Active = True And RawToDisk.Checked = True Then sw.Close()
+            Active = False
+        End SyncLock
     End Sub
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
