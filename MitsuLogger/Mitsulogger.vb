@@ -297,7 +297,7 @@ Public Class Mitsulogger
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Mitsulogger_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If My.Application.CommandLineArgs.Contains("debug") Then
             DebugMode = True
         End If
@@ -388,14 +388,14 @@ Public Class Mitsulogger
     Private Function LogMUT() As String
         Dim I As Integer
         Dim Retval As String
-        Dim D9800 As String
+        Dim LogRow As String
         Dim FirstCell As String
         Dim label As String
         Dim DisplayType As String
         Dim Data As String
         Dim Command As String
         Dim Formula As String
-        Dim UNC As String
+        Dim ResponseLength As String
         Dim Bytes As String
         Dim TempData As String
         Dim ReturnVariable As String
@@ -428,19 +428,19 @@ Public Class Mitsulogger
         If FirstLine Then
             FirstPass = True
             FirstLine = False
-            D9800 = Replace("LogID,LogEntryDate,LogEntrySeconds", ",", Delimiter)
+            LogRow = Replace("LogID,LogEntryDate,LogEntrySeconds", ",", Delimiter)
             For I = 0 To ListView1.Items.Count - 1
                 If ListView1.Items(I).Checked = True Then
-                    D9800 = D9800 & Delimiter & ListView1.Items(I).SubItems(0).Text
+                    LogRow = LogRow & Delimiter & ListView1.Items(I).SubItems(0).Text
                 End If
             Next
             If AFRMode.Text <> "none" Then
-                D9800 = D9800 & Delimiter & Replace(Wideband.Header, ",", Delimiter)
+                LogRow = LogRow & Delimiter & Replace(Wideband.Header, ",", Delimiter)
             End If
-            Header = D9800
-            D9800 = D9800 & vbCrLf & Samplenumber & Delimiter & Retval
+            Header = LogRow
+            LogRow = LogRow & vbCrLf & Samplenumber & Delimiter & Retval
         Else
-            D9800 = Samplenumber & Delimiter & Retval
+            LogRow = Samplenumber & Delimiter & Retval
         End If
         Formula = ""
         Data = ""
@@ -453,23 +453,23 @@ Public Class Mitsulogger
                 Command = ListView1.Items(I).SubItems(2).Text
                 Formula = ListView1.Items(I).SubItems(3).Text
                 DisplayType = ListView1.Items(I).SubItems(4).Text
-                UNC = ListView1.Items(I).SubItems(5).Text
+                ResponseLength = ListView1.Items(I).SubItems(5).Text
                 Formula = ReplaceVars(Formula)
                 If ListView1.Items(I).SubItems(2).Text <> "--" Then
                     If DemoMode.Checked Then
                         TempData = ""
-                        ' The demo makes UNC+1 random characters in the range 0–254 and puts the
-                        ' command byte in front. The result is cut to UNC characters so that it
-                        ' passes the echo check below.
-                        For ln = 1 To UNC + 1
+                        ' The demo makes ResponseLength+1 random characters in the range 0–254 and
+                        ' puts the command byte in front. The result is cut to ResponseLength
+                        ' characters so that it passes the echo check below.
+                        For ln = 1 To ResponseLength + 1
                             TempData = TempData & Chr(Int(255 * Rnd(System.DateTime.Now.Ticks)))
                         Next
-                        Bytes = Strings.Left(Chr(HexDec(Command)) & TempData, UNC)
+                        Bytes = Strings.Left(Chr(HexDec(Command)) & TempData, ResponseLength)
                         D2XX_Unit_NET.Sleep(Int(ResponseWait.Text))
                     Else
                         SendByte(Command)
                         D2XX_Unit_NET.Sleep(Int(ResponseWait.Text))
-                        Bytes = GetResponse(UNC)
+                        Bytes = GetResponse(ResponseLength)
                     End If
                 Else
                     ' Items marked "--" send no request. This fake reply starts with "--" so it
@@ -483,7 +483,7 @@ Public Class Mitsulogger
                 If (Bytes <> "" AndAlso UCase(Strings.Right("00" & DecHex(Asc(Strings.Left(Bytes, 1))), 2)) = UCase(ListView1.Items(I).SubItems(2).Text)) Or Strings.Left(Bytes, 2) = "--" Then
                     Select Case Command
                         Case "yy"
-                            If UNC = 2 Then
+                            If ResponseLength = 2 Then
                                 ReturnVariable = Int(Asc(Strings.Right(Bytes, 1)))
                             Else
                                 ReturnVariable = Int(Asc(Strings.Right(Bytes, Len(Bytes) - 1)))
@@ -537,11 +537,11 @@ Public Class Mitsulogger
                     If Len(Bytes) > 1 Then
                         ListView1.Items(I).SubItems(1).Text = label
                         LastLogValue(I) = label
-                        D9800 = D9800 & Delimiter & label
+                        LogRow = LogRow & Delimiter & label
 
                     Else
                         ListView1.Items(I).SubItems(1).Text = LastLogValue(I)
-                        D9800 = D9800 & Delimiter & LastLogValue(I)
+                        LogRow = LogRow & Delimiter & LastLogValue(I)
 
                     End If
                 End If
@@ -550,10 +550,10 @@ Public Class Mitsulogger
         Samplenumber = Samplenumber + 1
         If AFRMode.Text <> "none" Then
 
-            ReturnVariable = D9800 & Delimiter & Replace(Wideband.LogLine, ",", Delimiter)
+            ReturnVariable = LogRow & Delimiter & Replace(Wideband.LogLine, ",", Delimiter)
 
         Else
-            ReturnVariable = D9800
+            ReturnVariable = LogRow
         End If
         ' LogData is not set on the first call, so it never holds the header line.
         If FirstPass Then
@@ -642,8 +642,8 @@ Public Class Mitsulogger
     ''' this pass's value, and later ones still hold the previous pass's value.
     ''' </summary>
     Private Function ReplaceVars(ByVal iVar As String) As String
-        Dim RetVar As String
-        Dim Data As String
+        Dim ItemValue As String
+        Dim ItemName As String
         Dim I As Integer
         Dim TempVar14v As Double
         Dim TempVar11v As Double
@@ -657,11 +657,11 @@ Public Class Mitsulogger
         iVar = Replace(LCase(iVar), "injectorscale", InjectorPWscale)
 
         For I = 0 To ListView1.Items.Count - 1
-            Data = LCase(ListView1.Items(I).SubItems(0).Text)
-            RetVar = ListView1.Items(I).SubItems(1).Text
+            ItemName = LCase(ListView1.Items(I).SubItems(0).Text)
+            ItemValue = ListView1.Items(I).SubItems(1).Text
             ' Names are replaced as plain substrings in list order. A name contained in a longer
             ' name rewrites part of that longer name first.
-            iVar = Replace(LCase(iVar), Data, RetVar)
+            iVar = Replace(LCase(iVar), ItemName, ItemValue)
         Next
         Return iVar
     End Function

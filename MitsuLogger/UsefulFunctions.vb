@@ -90,7 +90,7 @@ Module UsefulFunctions
         End If
 
     End Sub
-    Function GetResponse(Optional ByVal num7 As Integer = 0) As String
+    Function GetResponse(Optional ByVal ByteCount As Integer = 0) As String
         Dim stmp As String
         Dim bOut As Integer
         FT_Status = FT_GetQueueStatus(FT_Handle, FT_RxQ_Bytes)
@@ -98,10 +98,10 @@ Module UsefulFunctions
             Return ""
         End If
         ' Zero means read everything currently queued.
-        If num7 = 0 Then num7 = FT_RxQ_Bytes
+        If ByteCount = 0 Then ByteCount = FT_RxQ_Bytes
         ' The buffer is padded with spaces; only the bOut bytes read are returned.
-        stmp = Space(num7 + 1)
-        FT_Status = FT_Read_String(FT_Handle, stmp, num7, bOut)
+        stmp = Space(ByteCount + 1)
+        FT_Status = FT_Read_String(FT_Handle, stmp, ByteCount, bOut)
         If (FT_Status <> FT_OK) Then
             Return ""
         End If

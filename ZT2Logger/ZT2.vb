@@ -17,7 +17,7 @@ Public Class ZT2
     Dim thirdbyte As Boolean
     Public sw As IO.StreamWriter
 
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub ZT2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SerialPort1.Close()
         ' Taken with the receive thread's write, as on stop, so sw is not closed under it.
         SyncLock Me
@@ -26,7 +26,7 @@ Public Class ZT2
         End SyncLock
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ZT2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ZT2_Header = "AFR,MAP,EGT,RPM,USER1"
         Header = ZT2_Header
         AutoDetect = True
@@ -255,7 +255,7 @@ Public Class ZT2
         My.Settings.Save()
     End Sub
 
-    Private Sub FolderBrowserDialog1_HelpRequest(ByVal sender As Object, ByVal e As System.EventArgs) Handles LogFolder.HelpRequest
+    Private Sub LogFolder_HelpRequest(ByVal sender As Object, ByVal e As System.EventArgs) Handles LogFolder.HelpRequest
 
     End Sub
 
