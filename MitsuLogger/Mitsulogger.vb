@@ -389,10 +389,8 @@ Public Class Mitsulogger
         Dim I As Integer
         Dim Retval As String
         Dim LogRow As String
-        Dim FirstCell As String
         Dim label As String
         Dim DisplayType As String
-        Dim Data As String
         Dim Command As String
         Dim Formula As String
         Dim ResponseLength As String
@@ -405,7 +403,6 @@ Public Class Mitsulogger
         Dim Delimiter As String
         Dim FirstPass As Boolean
         Dim ln As Object
-        Dim DebugLabel As String = ""
         'Get Injector Dead time and generate a latency scale.
         Bytes = ""
         InjLatencyFromDeadTime14v = Val(InjLatency14v.Text)
@@ -443,13 +440,10 @@ Public Class Mitsulogger
             LogRow = Samplenumber & Delimiter & Retval
         End If
         Formula = ""
-        Data = ""
         Command = ""
         For I = 0 To ListView1.Items.Count - 1
             Application.DoEvents()
             If ListView1.Items(I).Checked = True Then
-                Data = ListView1.Items(I).SubItems(0).Text
-                FirstCell = ListView1.Items(I).SubItems(1).Text
                 Command = ListView1.Items(I).SubItems(2).Text
                 Formula = ListView1.Items(I).SubItems(3).Text
                 DisplayType = ListView1.Items(I).SubItems(4).Text
@@ -484,16 +478,14 @@ Public Class Mitsulogger
                     Select Case Command
                         Case "yy"
                             If ResponseLength = 2 Then
-                                ReturnVariable = Int(Asc(Strings.Right(Bytes, 1)))
+                                ReturnVariable = Asc(Strings.Right(Bytes, 1))
                             Else
-                                ReturnVariable = Int(Asc(Strings.Right(Bytes, Len(Bytes) - 1)))
+                                ReturnVariable = Asc(Strings.Right(Bytes, Len(Bytes) - 1))
 
                             End If
                             label = Int(calceval(Formula, ReturnVariable, False))
                             'Handle global vars
                         Case "--"
-                            ReturnVariable = DebugLabel
-                            ReturnVariable = ""
                             ' Computed items get no raw value. A numeric result becomes a Decimal,
                             ' and anything else is logged as text.
                             ReturnVariable = calceval(Formula, "", 1)

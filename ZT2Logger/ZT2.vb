@@ -128,12 +128,12 @@ Public Class ZT2
                 ComPortName.Enabled = False
 
                 If RawToDisk.Checked = True Then
-                    Dim OutputName As Object
+                    Dim OutputName As String
                     ' Two-digit padding gives names like ZT2_YYYY-MM-DD-hhmmss.zt2, e.g. a month
                     ' of 5 becomes "05". LogPath must end in a backslash because the name is
                     ' appended directly.
                     OutputName = LogPath.Text & LogFileHeader & "_" & CStr(System.DateTime.Now.Year) & "-" & Microsoft.VisualBasic.Right("00" & System.DateTime.Now.Month, 2) & "-" & Microsoft.VisualBasic.Right("00" & System.DateTime.Now.Day, 2) & "-" & Microsoft.VisualBasic.Right("00" & System.DateTime.Now.Hour, 2) & Microsoft.VisualBasic.Right("00" & System.DateTime.Now.Minute, 2) & Microsoft.VisualBasic.Right("00" & System.DateTime.Now.Second, 2) & ".zt2"
-                    sw = IO.File.AppendText(OutputName.ToString)
+                    sw = IO.File.AppendText(OutputName)
                 End If
                 Active = True
             Else
